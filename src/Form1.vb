@@ -48,74 +48,18 @@ Public Class Form1
         dt.Columns.Add("結果", System.Type.GetType("System.String"))
 
         Dim strSeikihyougen(5) As String
-        Dim drow As DataRow
         Dim number As Integer
         For Each WebElement In WebBrowser1.Document.Body.All
             If WebElement.tagName = "TABLE" Then
                 ' Starting at -2 means the first TR of each table never flushes. A row's cells are
-                ' buffered and only written out when the next TR opens.
+                ' buffered and written out when the next TR opens, the last row's when the table ends.
                 Dim idx As Integer = -2
                 For Each subelm In WebElement.all
                     If subelm.tagName = "TR" Then
                         idx = idx + 1
                         number = 0
                         If idx > 0 Then
-                            ' On the first flush the buffer still holds Nothing in any slot that
-                            ' row did not fill, so a row with fewer than three TD cells makes
-                            ' .Length throw here.
-                            Dim a1 As String = strSeikihyougen(0)
-                            Dim a2 As String = strSeikihyougen(1)
-                            Dim a3 As String = strSeikihyougen(2)
-                            Dim a4 As Integer = a1.Length
-                            ' A 5-character first cell (for example "21:30") is taken as a time,
-                            ' so the row has no date cell and its cells shift one column right.
-                            If a4.ToString = 5 Then
-                                drow = dt.NewRow
-                                drow(0) = ""
-                                drow(1) = strSeikihyougen(0)
-                                drow(2) = strSeikihyougen(1)
-                                drow(3) = strSeikihyougen(2)
-                                drow(4) = strSeikihyougen(3)
-                                drow(5) = strSeikihyougen(4)
-                                dt.Rows.Add(drow)
-                            ElseIf a2.Length.ToString = 5 Then
-                                If a3.Length.ToString = 5 Then
-                                    drow = dt.NewRow
-                                    drow(0) = ""
-                                    drow(1) = ""
-                                    drow(2) = strSeikihyougen(0)
-                                    drow(3) = strSeikihyougen(1)
-                                    drow(4) = strSeikihyougen(2)
-                                    drow(5) = strSeikihyougen(3)
-                                    dt.Rows.Add(drow)
-                                Else
-                                    drow = dt.NewRow
-                                    drow(0) = strSeikihyougen(0)
-                                    drow(1) = strSeikihyougen(1)
-                                    drow(2) = strSeikihyougen(2)
-                                    drow(3) = strSeikihyougen(3)
-                                    drow(4) = strSeikihyougen(4)
-                                    drow(5) = strSeikihyougen(5)
-                                    dt.Rows.Add(drow)
-                                End If
-                            Else
-                                drow = dt.NewRow
-                                drow(0) = ""
-                                drow(1) = ""
-                                drow(2) = strSeikihyougen(0)
-                                drow(3) = strSeikihyougen(1)
-                                drow(4) = strSeikihyougen(2)
-                                drow(5) = strSeikihyougen(3)
-                                dt.Rows.Add(drow)
-                            End If
-                            ' Reset to "" so a shorter next row does not carry over cells from
-                            ' this one.
-                            strSeikihyougen(0) = ""
-                            strSeikihyougen(1) = ""
-                            strSeikihyougen(2) = ""
-                            strSeikihyougen(3) = ""
-                            strSeikihyougen(4) = ""
-                            strSeikihyougen(5) = ""
+                            AddRow(dt, strSeikihyougen)
                         End If
                     End If
                     If subelm.tagName = "TD" Then
@@ -125,6 +69,9 @@ Public Class Form1
                         number = number + 1
                     End If
                 Next
+                If idx >= 0 Then
+                    AddRow(dt, strSeikihyougen)
+                End If
             End If
         Next
         ' A new DataSet is built on every call, so a refresh replaces the rows instead of
@@ -139,8 +86,68 @@ Public Class Form1
 
     End Sub
 
+    Private Sub AddRow(ByVal dt As DataTable, ByVal strSeikihyougen() As String)
+        Dim drow As DataRow
+        ' On the first flush the buffer still holds Nothing in any slot that
+        ' row did not fill, so a row with fewer than three TD cells makes
+        ' .Length throw here.
+        Dim a1 As String = strSeikihyougen(0)
+        Dim a2 As String = strSeikihyougen(1)
+        Dim a3 As String = strSeikihyougen(2)
+        Dim a4 As Integer = a1.Length
+        ' A 5-character first cell (for example "21:30") is taken as a time,
+        ' so the row has no date cell and its cells shift one column right.
+        If a4.ToString = 5 Then
+            drow = dt.NewRow
+            drow(0) = ""
+            drow(1) = strSeikihyougen(0)
+            drow(2) = strSeikihyougen(1)
+            drow(3) = strSeikihyougen(2)
+            drow(4) = strSeikihyougen(3)
+            drow(5) = strSeikihyougen(4)
+            dt.Rows.Add(drow)
+        ElseIf a2.Length.ToString = 5 Then
+            If a3.Length.ToString = 5 Then
+                drow = dt.NewRow
+                drow(0) = ""
+                drow(1) = ""
+                drow(2) = strSeikihyougen(0)
+                drow(3) = strSeikihyougen(1)
+                drow(4) = strSeikihyougen(2)
+                drow(5) = strSeikihyougen(3)
+                dt.Rows.Add(drow)
+            Else
+                drow = dt.NewRow
+                drow(0) = strSeikihyougen(0)
+                drow(1) = strSeikihyougen(1)
+                drow(2) = strSeikihyougen(2)
+                drow(3) = strSeikihyougen(3)
+                drow(4) = strSeikihyougen(4)
+                drow(5) = strSeikihyougen(5)
+                dt.Rows.Add(drow)
+            End If
+        Else
+            drow = dt.NewRow
+            drow(0) = ""
+            drow(1) = ""
+            drow(2) = strSeikihyougen(0)
+            drow(3) = strSeikihyougen(1)
+            drow(4) = strSeikihyougen(2)
+            drow(5) = strSeikihyougen(3)
+            dt.Rows.Add(drow)
+        End If
+        ' Reset to "" so a shorter next row does not carry over cells from
+        ' this one.
+        strSeikihyougen(0) = ""
+        strSeikihyougen(1) = ""
+        strSeikihyougen(2) = ""
+        strSeikihyougen(3) = ""
+        strSeikihyougen(4) = ""
+        strSeikihyougen(5) = ""
+    End Sub
+
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        GoAccess("http://www.gaitame.com/market/yosoku/index.html")
+        GoAccess(My.Settings.YosokuURL)
         GoSeikihyougen()
     End Sub
 
@@ -148,7 +155,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        GoAccess("http://www.gaitame.com/market/yosoku/index.html")
+        GoAccess(My.Settings.YosokuURL)
         GoSeikihyougen()
     End Sub
 

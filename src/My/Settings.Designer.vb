@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.gaitame.com/market/yosoku/index.html")>  _
+        Public ReadOnly Property YosokuURL() As String
+            Get
+                Return CType(Me("YosokuURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
