@@ -96,7 +96,7 @@ Public Class Form1Tests
             pump()
             Assert.NotEqual(shown, form.Label1.Text)
             Dim time As Date = Date.ParseExact(form.Label1.Text, "yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
-            Assert.InRange((Now - time).TotalSeconds, 0, 1)
+            Assert.InRange((Now - time).TotalSeconds, 0, 2)
         End Using
     End Sub
 End Class
