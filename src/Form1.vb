@@ -13,10 +13,11 @@ Public Class Form1
     End Sub
 
     Private Sub GoAccess(ByVal URLAPI As String)
+        Button1.Enabled = False
         Try
             WebBrowser1.Navigate(URLAPI)
-            ' DoEvents keeps the UI pumping while waiting, so clicks such as Button1 can re-enter
-            ' this method before navigation completes.
+            ' DoEvents keeps the UI pumping while waiting, so Button1 stays disabled until
+            ' navigation completes; a click could otherwise re-enter this method.
             Do Until WebBrowser1.ReadyState = WebBrowserReadyState.Complete
                 Debug.Print(WebBrowser1.ReadyState)
                 Application.DoEvents()
@@ -27,6 +28,7 @@ Public Class Form1
         Catch ex As Exception
             Me.Text = "経済指標予測　　　（ページの読み込みに失敗しました）"
         End Try
+        Button1.Enabled = True
         Dim Str As String = WebBrowser1.Document.Body.OuterHtml
         ' Dropping BR tags keeps each cell's InnerText on one line.
         Str = Str.Replace("<BR>", "")
@@ -51,8 +53,9 @@ Public Class Form1
         Dim number As Integer
         For Each WebElement In WebBrowser1.Document.Body.All
             If WebElement.tagName = "TABLE" Then
-                ' Starting at -2 means the first TR of each table never flushes. A row's cells are
-                ' buffered and written out when the next TR opens, the last row's when the table ends.
+                ' Starting at -2 means the first two TRs of each table flush nothing and empty the
+                ' buffer, so the header row is dropped. A row's cells are buffered and written out
+                ' when the next TR opens, the last row's when the table ends.
                 Dim idx As Integer = -2
                 For Each subelm In WebElement.all
                     If subelm.tagName = "TR" Then
@@ -60,6 +63,8 @@ Public Class Form1
                         number = 0
                         If idx > 0 Then
                             AddRow(dt, strSeikihyougen)
+                        Else
+                            strSeikihyougen = New String() {"", "", "", "", "", ""}
                         End If
                     End If
                     If subelm.tagName = "TD" Then
@@ -78,7 +83,10 @@ Public Class Form1
         ' appending.
         DataGridView1.DataSource = ds.Tables("今週の経済予測")
         DataGridView1.AutoResizeColumns()
-        Me.Text = "経済指標予測　　　（正常に読込みました）"
+        ' A page that failed to load leaves no rows and keeps its failure title.
+        If dt.Rows.Count > 0 Then
+            Me.Text = "経済指標予測　　　（正常に読込みました）"
+        End If
 
         ' This replaces the page in WebBrowser1, so it must run after the table has been read from
         ' it. The 234x60 size matches the control.
@@ -88,9 +96,6 @@ Public Class Form1
 
     Private Sub AddRow(ByVal dt As DataTable, ByVal strSeikihyougen() As String)
         Dim drow As DataRow
-        ' On the first flush the buffer still holds Nothing in any slot that
-        ' row did not fill, so a row with fewer than three TD cells makes
-        ' .Length throw here.
         Dim a1 As String = strSeikihyougen(0)
         Dim a2 As String = strSeikihyougen(1)
         Dim a3 As String = strSeikihyougen(2)

@@ -63,6 +63,15 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub StartTakesAFirstRowOfFewerThanThreeCells()
+        Serve(Table & "<tr><td>予定なし</td></tr></table></body></html>")
+        Using form As New Form1
+            form.Show()
+            Assert.Equal({"||予定なし|||"}, Rows(form))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RefreshReplacesTheRows()
         Serve(Table & "<tr><td>12月14日(月)</td><td>08:50</td><td>日銀短観</td><td>14</td><td>15</td><td>15</td></tr></table></body></html>")
         Using form As New Form1
@@ -78,6 +87,7 @@ Public Class Form1Tests
         Using form As New Form1
             form.Show()
             Assert.Empty(Rows(form))
+            Assert.EndsWith("（ページの読み込みに失敗しました）", form.Text)
         End Using
     End Sub
 
