@@ -1,6 +1,6 @@
 Public Class Form1
 
-    Private Sub banaer()
+    Private Sub ShowBanner()
         Dim str As String = "<HTML><BODY><span style=position:absolute;left:0px;top:0px>"
         str = str & "<IFRAME frameBorder=0 allowTransparency=true height=60 width=234 marginHeight=0 scrolling=no src=http://ad.jp.ap.valuecommerce.com/servlet/htmlbanner?sid=YOUR_SID&pid=YOUR_PID MarginWidth=0>"
         str = str & "<script Language=javascript Src=http://ad.jp.ap.valuecommerce.com/servlet/jsbanner?sid=YOUR_SID&pid=YOUR_PID>"
@@ -90,7 +90,7 @@ Public Class Form1
 
         ' This replaces the page in WebBrowser1, so it must run after the table has been read from
         ' it. The 234x60 size matches the control.
-        banaer()
+        ShowBanner()
 
     End Sub
 
