@@ -96,13 +96,9 @@ Public Class Form1
 
     Private Sub AddRow(ByVal dt As DataTable, ByVal strSeikihyougen() As String)
         Dim drow As DataRow
-        Dim a1 As String = strSeikihyougen(0)
-        Dim a2 As String = strSeikihyougen(1)
-        Dim a3 As String = strSeikihyougen(2)
-        Dim a4 As Integer = a1.Length
         ' A 5-character first cell (for example "21:30") is taken as a time,
         ' so the row has no date cell and its cells shift one column right.
-        If a4.ToString = 5 Then
+        If strSeikihyougen(0).Length = 5 Then
             drow = dt.NewRow
             drow(0) = ""
             drow(1) = strSeikihyougen(0)
@@ -111,8 +107,8 @@ Public Class Form1
             drow(4) = strSeikihyougen(3)
             drow(5) = strSeikihyougen(4)
             dt.Rows.Add(drow)
-        ElseIf a2.Length.ToString = 5 Then
-            If a3.Length.ToString = 5 Then
+        ElseIf strSeikihyougen(1).Length = 5 Then
+            If strSeikihyougen(2).Length = 5 Then
                 drow = dt.NewRow
                 drow(0) = ""
                 drow(1) = ""
