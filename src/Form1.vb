@@ -36,7 +36,7 @@ Public Class Form1
         WebBrowser1.DocumentText = Str
     End Sub
 
-    Public Sub GoSeikihyougen()
+    Public Sub ReadTable()
         Dim WebElement As Object
         Dim subelm As Object
         Dim ds As New DataSet("経済指標")
@@ -49,7 +49,7 @@ Public Class Form1
         dt.Columns.Add("予想", System.Type.GetType("System.String"))
         dt.Columns.Add("結果", System.Type.GetType("System.String"))
 
-        Dim strSeikihyougen(5) As String
+        Dim strCells(5) As String
         Dim number As Integer
         For Each WebElement In WebBrowser1.Document.Body.All
             If WebElement.tagName = "TABLE" Then
@@ -62,20 +62,20 @@ Public Class Form1
                         idx = idx + 1
                         number = 0
                         If idx > 0 Then
-                            AddRow(dt, strSeikihyougen)
+                            AddRow(dt, strCells)
                         Else
-                            strSeikihyougen = New String() {"", "", "", "", "", ""}
+                            strCells = New String() {"", "", "", "", "", ""}
                         End If
                     End If
                     If subelm.tagName = "TD" Then
                         ' The buffer holds six cells (0 to 5). A seventh TD in one row throws
                         ' IndexOutOfRangeException, which nothing in this method catches.
-                        strSeikihyougen(number) = subelm.InnerText
+                        strCells(number) = subelm.InnerText
                         number = number + 1
                     End If
                 Next
                 If idx >= 0 Then
-                    AddRow(dt, strSeikihyougen)
+                    AddRow(dt, strCells)
                 End If
             End If
         Next
@@ -94,62 +94,62 @@ Public Class Form1
 
     End Sub
 
-    Private Sub AddRow(ByVal dt As DataTable, ByVal strSeikihyougen() As String)
+    Private Sub AddRow(ByVal dt As DataTable, ByVal strCells() As String)
         Dim drow As DataRow
         ' A 5-character first cell (for example "21:30") is taken as a time,
         ' so the row has no date cell and its cells shift one column right.
-        If strSeikihyougen(0).Length = 5 Then
+        If strCells(0).Length = 5 Then
             drow = dt.NewRow
             drow(0) = ""
-            drow(1) = strSeikihyougen(0)
-            drow(2) = strSeikihyougen(1)
-            drow(3) = strSeikihyougen(2)
-            drow(4) = strSeikihyougen(3)
-            drow(5) = strSeikihyougen(4)
+            drow(1) = strCells(0)
+            drow(2) = strCells(1)
+            drow(3) = strCells(2)
+            drow(4) = strCells(3)
+            drow(5) = strCells(4)
             dt.Rows.Add(drow)
-        ElseIf strSeikihyougen(1).Length = 5 Then
-            If strSeikihyougen(2).Length = 5 Then
+        ElseIf strCells(1).Length = 5 Then
+            If strCells(2).Length = 5 Then
                 drow = dt.NewRow
                 drow(0) = ""
                 drow(1) = ""
-                drow(2) = strSeikihyougen(0)
-                drow(3) = strSeikihyougen(1)
-                drow(4) = strSeikihyougen(2)
-                drow(5) = strSeikihyougen(3)
+                drow(2) = strCells(0)
+                drow(3) = strCells(1)
+                drow(4) = strCells(2)
+                drow(5) = strCells(3)
                 dt.Rows.Add(drow)
             Else
                 drow = dt.NewRow
-                drow(0) = strSeikihyougen(0)
-                drow(1) = strSeikihyougen(1)
-                drow(2) = strSeikihyougen(2)
-                drow(3) = strSeikihyougen(3)
-                drow(4) = strSeikihyougen(4)
-                drow(5) = strSeikihyougen(5)
+                drow(0) = strCells(0)
+                drow(1) = strCells(1)
+                drow(2) = strCells(2)
+                drow(3) = strCells(3)
+                drow(4) = strCells(4)
+                drow(5) = strCells(5)
                 dt.Rows.Add(drow)
             End If
         Else
             drow = dt.NewRow
             drow(0) = ""
             drow(1) = ""
-            drow(2) = strSeikihyougen(0)
-            drow(3) = strSeikihyougen(1)
-            drow(4) = strSeikihyougen(2)
-            drow(5) = strSeikihyougen(3)
+            drow(2) = strCells(0)
+            drow(3) = strCells(1)
+            drow(4) = strCells(2)
+            drow(5) = strCells(3)
             dt.Rows.Add(drow)
         End If
         ' Reset to "" so a shorter next row does not carry over cells from
         ' this one.
-        strSeikihyougen(0) = ""
-        strSeikihyougen(1) = ""
-        strSeikihyougen(2) = ""
-        strSeikihyougen(3) = ""
-        strSeikihyougen(4) = ""
-        strSeikihyougen(5) = ""
+        strCells(0) = ""
+        strCells(1) = ""
+        strCells(2) = ""
+        strCells(3) = ""
+        strCells(4) = ""
+        strCells(5) = ""
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         GoAccess(My.Settings.YosokuURL)
-        GoSeikihyougen()
+        ReadTable()
     End Sub
 
     Private Sub DataGridView1_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
@@ -157,7 +157,7 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         GoAccess(My.Settings.YosokuURL)
-        GoSeikihyougen()
+        ReadTable()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
